@@ -26,7 +26,7 @@ Public Class Host
         Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
         listener.Stop()
         BaseUrl = "http://127.0.0.1:" & port & "/"
-        Dim start As New ProcessStartInfo("bash") With {.RedirectStandardOutput = True}
+        Dim start As New ProcessStartInfo("bash")
         start.ArgumentList.Add(Path.Combine(root, "serve.sh"))
         start.ArgumentList.Add(site)
         start.ArgumentList.Add(port.ToString())
