@@ -21,7 +21,7 @@ Partial Class hosts_processwrslmanuallaunch
         ' Values are escaped for single-quoted JavaScript literals; the recording id goes sixth,
         ' the file-transfer flag last.
         vbArgument = "parent.openRSLTab(" & "'" & HttpUtility.JavaScriptStringEncode(vbParm1) & "','" & HttpUtility.JavaScriptStringEncode(vbParm2) & "','" & HttpUtility.JavaScriptStringEncode(vbParm3) & "','" & HttpUtility.JavaScriptStringEncode(vbParm4) & "','" & HttpUtility.JavaScriptStringEncode(vbParm5) & "','" & HttpUtility.JavaScriptStringEncode(CStr(Session("SessionRecordingID"))) & "','" & HttpUtility.JavaScriptStringEncode(vbParm6) & "');"
-        ScriptManager.RegisterStartupScript(Page, Me.GetType(), "OpenWindow", vbArgument.ToString, True)
+        ScriptManager.RegisterStartupScript(Page, Me.GetType(), "OpenWindow", vbArgument, True)
 
     End Sub
 
